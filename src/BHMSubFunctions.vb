@@ -1,0 +1,29 @@
+Imports System.Windows.Forms
+
+Public Class BHMSubFunctions
+    Private Const Title As String = "System Options"
+    ''' <summary>
+    ''' Returns True once the procedure runs without throwing; after an exception the message is
+    ''' shown and the unset result stays False.
+    ''' </summary>
+    Public Shared Function GetLastesExchangeRate(ByRef Value As Double, ByRef SQLOpen As System.Data.SqlClient.SqlConnection, ByRef IDCurrency1 As Integer, ByRef IDCurrency2 As Integer) As Boolean
+        Try
+
+
+            Dim cmd As New SqlClient.SqlCommand
+            Dim SQL As String
+            SQL = "DATA_CHTheoDoiTyGia_LoadLastes"
+            cmd.CommandText = SQL
+            cmd.Connection = SQLOpen
+            ' CommandText is read as a procedure name, not as SQL text.
+            cmd.CommandType = CommandType.StoredProcedure
+            Dim reader As SqlClient.SqlDataReader
+            reader = cmd.ExecuteReader()
+            GetLastesExchangeRate = True
+
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+End Class
