@@ -5,7 +5,7 @@ Option Explicit On
 ''' </summary>
 Module mLib
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
     Public Const FORMAT_DATE_TIME As String = "MMMddyyyy hh:mm:ss"
     Public Const FORMAT_NUMBER As String = "######"
     Public Const FORMAT_CURRENTCY As String = "######.00"
