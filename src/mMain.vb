@@ -22,7 +22,8 @@ Module mMain
         Col.DBWork = DBWork
         Dim ColDonViTienTe As New BLData60.BLColIndex
         For Each Item As String In ConfigurationManager.AppSettings("DonViTienTe").Split(";"c)
-            ColDonViTienTe.Add(New BLData60.BLIndex(CInt(Item.Split("="c)(0)), Item.Split("="c)(1)))
+            Dim Part() As String = Item.Split("="c)
+            ColDonViTienTe.Add(New BLData60.BLIndex(CInt(Part(0)), Part(1)))
         Next
         Dim frm As New frmTheoDoiTyGia
         frm.Col = Col
