@@ -56,15 +56,15 @@ Friend Class frmTheoDoiTyGia
             End If
         Catch ex As Exception
             errString = "NgayThang sai"
-            GoTo Err_Renamed
+            GoTo Err_CheckValid
         End Try
         CheckValid = True
-Exit_Renamed:
+Exit_CheckValid:
         Exit Function
-Err_Renamed:
+Err_CheckValid:
         MessageBox.Show(errString, Me.Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         CheckValid = False
-        GoTo Exit_Renamed
+        GoTo Exit_CheckValid
     End Function
     Public Property Col() As BLColTheoDoiTyGia
         Get
