@@ -153,12 +153,11 @@ Err_CheckValid:
     ''' ColDonViTienTe must be set first. On an exception it shows the message and returns False.
     ''' </summary>
     Public Function PrepareControls() As Boolean
-        Dim ex As Exception
         Try
             Me.ColDonViTienTe.ShowToComboBox(Me.cboCurrency1)
             Me.ColDonViTienTe.ShowToComboBox(Me.cboCurrency2)
             Return True
-        Catch ex
+        Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.mObject.Title,
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
 
