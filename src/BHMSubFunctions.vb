@@ -12,9 +12,7 @@ Public Class BHMSubFunctions
 
 
             Dim cmd As New SqlClient.SqlCommand
-            Dim SQL As String
-            SQL = "DATA_CHTheoDoiTyGia_LoadLastes"
-            cmd.CommandText = SQL
+            cmd.CommandText = "DATA_CHTheoDoiTyGia_LoadLastes"
             cmd.Connection = SQLOpen
             ' CommandText is read as a procedure name, not as SQL text.
             cmd.CommandType = CommandType.StoredProcedure
