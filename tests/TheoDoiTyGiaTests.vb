@@ -1,8 +1,8 @@
 ''' <summary>
-''' One test a job of ../shared/JOBS.md, through the program's own joining (mMain.CreateDialog) and the
-''' real dialog, against the SQL Server stand-in started in this process on a free port.
+''' The dialog's modes and GetLastesExchangeRate, through the program's own joining (mMain.CreateDialog)
+''' and the real dialog, against the SQL Server stand-in started in this process on a free port.
 ''' </summary>
-Public Class JobTests
+Public Class TheoDoiTyGiaTests
     Implements IDisposable
     ' Each message box that a test shows is closed and kept here as its text and caption.
     Private ReadOnly Messages As New List(Of String())
@@ -70,7 +70,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J1_InputModeSavesEachEntryAndStopClosesWithOk()
+    Public Sub InputModeSavesEachEntryAndStopClosesWithOk()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         Dim frm As frmTheoDoiTyGia = CreateDialog(DBWork, True)
         Assert.Equal(DialogResult.OK, Run(frm, Sub()
@@ -86,7 +86,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J1_WithoutIsSaveInputTheEntryJoinsColUnsaved()
+    Public Sub WithoutIsSaveInputTheEntryJoinsColUnsaved()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         Dim frm As frmTheoDoiTyGia = CreateDialog(DBWork, True)
         frm.IsSaveInput = False
@@ -99,7 +99,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J2_SingleModeMovesTheButtonsAndOkHandsBackTheEntry()
+    Public Sub SingleModeMovesTheButtonsAndOkHandsBackTheEntry()
         Dim frm As frmTheoDoiTyGia = CreateDialog(Connect(), False)
         Assert.Equal(DialogResult.OK, Run(frm, Sub()
             Assert.False(frm.cmdNone.Visible)
@@ -114,7 +114,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J3_CancelClosesAndAddsNothing()
+    Public Sub CancelClosesAndAddsNothing()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         Dim frm As frmTheoDoiTyGia = CreateDialog(DBWork, True)
         Assert.Equal(DialogResult.Cancel, Run(frm, Sub()
@@ -126,7 +126,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_AnUnreadableDateIsRefusedAndAnEmptyOnePasses()
+    Public Sub AnUnreadableDateIsRefusedAndAnEmptyOnePasses()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         Dim frm As frmTheoDoiTyGia = CreateDialog(DBWork, True)
         Run(frm, Sub()
@@ -143,7 +143,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J5_GetLastesExchangeRateGivesThePairsLatestDate()
+    Public Sub GetLastesExchangeRateGivesThePairsLatestDate()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         ' The older date of each pair is saved last.
         For Each Row As String In {"2026-12-16|1|2|0.5", "2026-12-14|1|2|0.25", "2026-12-15|2|1|25400", "2026-12-13|2|1|25000"}
@@ -162,7 +162,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J5_OnAClosedConnectionTheMessageShowsAndItReturnsFalse()
+    Public Sub GetLastesExchangeRateOnAClosedConnectionShowsTheMessageAndReturnsFalse()
         Dim DBWork As SqlClient.SqlConnection = Connect()
         DBWork.Close()
         Assert.False(BHMSubFunctions.GetLastesExchangeRate(0, DBWork, 1, 2))
